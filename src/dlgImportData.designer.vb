@@ -1,0 +1,134 @@
+Option Compare Text
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class dlgImportData
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents btnImport As System.Windows.Forms.Button
+    Friend WithEvents tableList As System.Windows.Forms.CheckedListBox
+    Friend WithEvents btnSelectBackupFile As System.Windows.Forms.Button
+    Friend WithEvents exportFileName As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(dlgImportData))
+        Me.btnCancel = New System.Windows.Forms.Button
+        Me.btnImport = New System.Windows.Forms.Button
+        Me.tableList = New System.Windows.Forms.CheckedListBox
+        Me.btnSelectBackupFile = New System.Windows.Forms.Button
+        Me.exportFileName = New System.Windows.Forms.TextBox
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.cbDeleteExisting = New System.Windows.Forms.CheckBox
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.SuspendLayout()
+        '
+        'btnCancel
+        '
+        Me.btnCancel.Location = New System.Drawing.Point(327, 271)
+        Me.btnCancel.Name = "btnCancel"
+        Me.btnCancel.Size = New System.Drawing.Size(75, 23)
+        Me.btnCancel.TabIndex = 7
+        Me.btnCancel.Text = "Close"
+        '
+        'btnImport
+        '
+        Me.btnImport.Enabled = False
+        Me.btnImport.Location = New System.Drawing.Point(239, 271)
+        Me.btnImport.Name = "btnImport"
+        Me.btnImport.Size = New System.Drawing.Size(75, 23)
+        Me.btnImport.TabIndex = 6
+        Me.btnImport.Text = "Import"
+        '
+        'tableList
+        '
+        Me.tableList.CheckOnClick = True
+        Me.tableList.Location = New System.Drawing.Point(7, 159)
+        Me.tableList.Name = "tableList"
+        Me.tableList.Size = New System.Drawing.Size(392, 94)
+        Me.tableList.TabIndex = 8
+        '
+        'btnSelectBackupFile
+        '
+        Me.btnSelectBackupFile.Location = New System.Drawing.Point(375, 127)
+        Me.btnSelectBackupFile.Name = "btnSelectBackupFile"
+        Me.btnSelectBackupFile.Size = New System.Drawing.Size(24, 23)
+        Me.btnSelectBackupFile.TabIndex = 11
+        Me.btnSelectBackupFile.Text = "..."
+        '
+        'exportFileName
+        '
+        Me.exportFileName.Location = New System.Drawing.Point(82, 127)
+        Me.exportFileName.Name = "exportFileName"
+        Me.exportFileName.ReadOnly = True
+        Me.exportFileName.Size = New System.Drawing.Size(285, 20)
+        Me.exportFileName.TabIndex = 10
+        '
+        'Label2
+        '
+        Me.Label2.Location = New System.Drawing.Point(4, 127)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(72, 23)
+        Me.Label2.TabIndex = 9
+        Me.Label2.Text = "Import From:"
+        '
+        'cbDeleteExisting
+        '
+        Me.cbDeleteExisting.AutoSize = True
+        Me.cbDeleteExisting.Checked = True
+        Me.cbDeleteExisting.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.cbDeleteExisting.Location = New System.Drawing.Point(12, 260)
+        Me.cbDeleteExisting.Name = "cbDeleteExisting"
+        Me.cbDeleteExisting.Size = New System.Drawing.Size(197, 17)
+        Me.cbDeleteExisting.TabIndex = 12
+        Me.cbDeleteExisting.Text = "Delete existing data before importing"
+        Me.cbDeleteExisting.UseVisualStyleBackColor = True
+        '
+        'Label1
+        '
+        Me.Label1.Location = New System.Drawing.Point(7, 3)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(395, 110)
+        Me.Label1.TabIndex = 13
+        Me.Label1.Text = resources.GetString("Label1.Text")
+        '
+        'dlgImportData
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(410, 329)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.cbDeleteExisting)
+        Me.Controls.Add(Me.btnSelectBackupFile)
+        Me.Controls.Add(Me.exportFileName)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.tableList)
+        Me.Controls.Add(Me.btnCancel)
+        Me.Controls.Add(Me.btnImport)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "dlgImportData"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Data Import"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents cbDeleteExisting As System.Windows.Forms.CheckBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+End Class
