@@ -186,9 +186,10 @@ Public Class Form1
             cmd.CommandTimeout = CInt(commandTimeout)
             Dim da As New OleDbDataAdapter(cmd)
             da.Fill(ds, "Result")
-            ' The name "Result" must match the table name given to Fill above.
-            resultGrid.DataMember = "Result"
             resultGrid.DataSource = ds
+            ' The name "Result" must match the table name given to Fill above. It is set after
+            ' DataSource, because Mono's grid clears DataMember when DataSource changes.
+            resultGrid.DataMember = "Result"
             SelectResutTab()
             ShowStatusMessage(ds.Tables("Result").Rows.Count & " row(s) selected")
             Return True
