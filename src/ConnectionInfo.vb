@@ -72,6 +72,7 @@ Public Class ConnectionInfo
             ' may contain spaces, lands in group 1 and a bare one in group 2.
             m = rx.Match(ConnectionString)
             If m.Success Then
+                DatabaseType = DatabaseTypeEnum.Access
                 If m.Groups(1).Success Then
                     DatabaseName = m.Groups(1).Value
                 ElseIf m.Groups(2).Success Then
