@@ -43,6 +43,8 @@ Partial Class Form1
     Friend WithEvents mnuRestoreDatabase As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuExportData As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuImportData As System.Windows.Forms.MenuItem
     Friend WithEvents resultGrid As System.Windows.Forms.DataGridView
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
@@ -65,6 +67,8 @@ Partial Class Form1
         Me.MenuItem6 = New System.Windows.Forms.MenuItem
         Me.mnuBackupDatabase = New System.Windows.Forms.MenuItem
         Me.mnuRestoreDatabase = New System.Windows.Forms.MenuItem
+        Me.mnuExportData = New System.Windows.Forms.MenuItem
+        Me.mnuImportData = New System.Windows.Forms.MenuItem
         Me.MenuItem8 = New System.Windows.Forms.MenuItem
         Me.MenuItem9 = New System.Windows.Forms.MenuItem
         Me.StatusBar1 = New System.Windows.Forms.StatusBar
@@ -179,7 +183,7 @@ Partial Class Form1
         'MenuItem6
         '
         Me.MenuItem6.Index = 2
-        Me.MenuItem6.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuBackupDatabase, Me.mnuRestoreDatabase, Me.MenuItem8, Me.MenuItem9})
+        Me.MenuItem6.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuBackupDatabase, Me.mnuRestoreDatabase, Me.mnuExportData, Me.mnuImportData, Me.MenuItem8, Me.MenuItem9})
         Me.MenuItem6.Text = "&Tools"
         '
         'mnuBackupDatabase
@@ -194,14 +198,24 @@ Partial Class Form1
         Me.mnuRestoreDatabase.Index = 1
         Me.mnuRestoreDatabase.Text = "&Restore Database..."
         '
+        'mnuExportData
+        '
+        Me.mnuExportData.Index = 2
+        Me.mnuExportData.Text = "&Export Data..."
+        '
+        'mnuImportData
+        '
+        Me.mnuImportData.Index = 3
+        Me.mnuImportData.Text = "&Import Data..."
+        '
         'MenuItem8
         '
-        Me.MenuItem8.Index = 2
+        Me.MenuItem8.Index = 4
         Me.MenuItem8.Text = "-"
         '
         'MenuItem9
         '
-        Me.MenuItem9.Index = 3
+        Me.MenuItem9.Index = 5
         Me.MenuItem9.Text = "Reinitiali&ze Database..."
         '
         'StatusBar1

@@ -482,7 +482,7 @@ Public Class Form1
         dlg.ShowDialog(Me)
     End Sub
 
-    Private Sub mnuExportData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuExportData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportData.Click
         Dim connInfo As New ConnectionInfo
         connInfo.Parse(connectionString)
         Dim dlg As New dlgExportData(connInfo, connection)
@@ -490,7 +490,7 @@ Public Class Form1
         dlg.ShowDialog(Me)
     End Sub
 
-    Private Sub mnuImportData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuImportData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImportData.Click
         Dim connInfo As New ConnectionInfo
         connInfo.Parse(connectionString)
         Dim dlg As New dlgImportData(connInfo, connection)
