@@ -1,7 +1,6 @@
 Option Compare Text
 
 Imports System.Data.OleDb
-Imports System.Xml
 
 ''' <summary>
 ''' Lists the user tables and writes the checked ones, with their schema, to one XML file that the
@@ -27,8 +26,6 @@ Public Class dlgExportData
         connection = c
 
     End Sub
-
-    Private srcds As DataSet
 
     Private Sub dlgImportData_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -72,33 +69,6 @@ Public Class dlgExportData
         If Not fd.ShowDialog() = Windows.Forms.DialogResult.OK Then Exit Sub
 
         exportFileName.Text = fd.FileName
-
-        Try
-
-            Cursor.Current = Cursors.WaitCursor
-
-            srcds = New DataSet()
-            Dim settings As New XmlReaderSettings()
-            settings.DtdProcessing = DtdProcessing.Prohibit
-            settings.XmlResolver = Nothing
-            Using xr As XmlReader = XmlReader.Create(exportFileName.Text, settings)
-                srcds.ReadXml(xr, XmlReadMode.Auto)
-            End Using
-
-            For Each t As DataTable In srcds.Tables
-                tableList.Items.Add(t.TableName)
-            Next
-            Dim i As Integer
-            For i = 0 To tableList.Items.Count - 1
-                tableList.SetItemChecked(i, True)
-            Next
-
-        Catch e1 As Exception
-            MsgBox("Error reading import file: " + e1.Message, MsgBoxStyle.Exclamation, "Error")
-        Finally
-            Cursor.Current = Cursors.Default
-        End Try
-
 
     End Sub
 
