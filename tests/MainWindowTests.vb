@@ -10,7 +10,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub StartsWithStoredConnection()
-        Dim folder As String = NewDatabase("sched", "create table jobs (id integer)")
+        NewDatabase("sched", "create table jobs (id integer)")
         Dim f As Form1 = StartMain(SqlServer("sched"))
         Assert.Equal("Connected to " & SqlServer("sched"), Status(f))
         Assert.True(f.cmdQueryExecute.Enabled)

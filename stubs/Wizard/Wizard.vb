@@ -110,7 +110,6 @@ Namespace Global.ActiproSoftware.Wizard
                 captionLabel.Text = value.PageCaption
                 descriptionLabel.Text = value.PageDescription
                 value.Visible = True
-                value.BringToFront()
                 backButton.Enabled = index > 0
                 nextButton.Enabled = index < pageList.Count - 1
                 finishButton.Enabled = index = pageList.Count - 1
