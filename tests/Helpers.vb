@@ -51,7 +51,7 @@ Friend Module Env
     ''' Stores the connection string where Form1 reads it (Nothing: none), then shows Form1.
     ''' </summary>
     Function StartMain(ByVal connectionString As String) As Form1
-        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("Software\RenroTia", False)
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("Software\RenroTia\adTempus", False)
         If connectionString IsNot Nothing Then
             Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\RenroTia\adTempus\Database").SetValue("connectionString", connectionString)
         End If

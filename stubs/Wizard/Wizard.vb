@@ -67,7 +67,8 @@ Namespace Global.ActiproSoftware.Wizard
 
         Public Sub New()
             pageList = New WizardPageCollection(Me)
-            header.SetBounds(0, 0, 517, 66)
+            header.Dock = DockStyle.Top
+            header.Height = 66
             header.BackColor = SystemColors.Window
             captionLabel.SetBounds(17, 10, 480, 18)
             captionLabel.Font = New Font(Font, FontStyle.Bold)
