@@ -111,22 +111,20 @@ Namespace Global.System.Data.OleDb
             m = Regex.Match(sql, "^\s*(?<verb>BACKUP|RESTORE)\s+DATABASE\s+" & Name & Disk & "(?<options>.*)$", Options)
             If m.Success Then
                 If m.Groups("verb").Value.Equals("BACKUP", StringComparison.OrdinalIgnoreCase) Then
-                    Backup(NameIn(m), FileOf(m), m.Groups("options").Value)
+                    Backup(NameIn(m), Literal(m.Groups("file")), m.Groups("options").Value)
                 Else
-                    Restore(NameIn(m), FileOf(m), m.Groups("options").Value)
+                    Restore(NameIn(m), Literal(m.Groups("file")), m.Groups("options").Value)
                 End If
                 Return Nothing
             End If
             m = Regex.Match(sql, "^\s*RESTORE\s+(?<kind>HEADERONLY|FILELISTONLY)" & Disk, Options)
             If m.Success Then
-                Dim media As String = FileOf(m)
-                If Not IO.File.Exists(media) Then Throw New IO.FileNotFoundException("Cannot open backup device '" & media & "': the file does not exist", media)
                 Dim query As String = "SELECT position AS Position, database_name AS DatabaseName, start_date AS BackupStartDate, backup_name AS BackupName FROM backupset ORDER BY position"
                 If m.Groups("kind").Value.Equals("FILELISTONLY", StringComparison.OrdinalIgnoreCase) Then
                     query = "SELECT logical_name AS LogicalName, physical_name AS PhysicalName FROM backupset WHERE position = 1"
                 End If
                 ' Left closed: an adapter's Fill opens and closes it.
-                Return New SqliteCommand(query, New SqliteConnection(OleDbConnection.FileSetting(media)))
+                Return New SqliteCommand(query, New SqliteConnection(MediaSetting(Literal(m.Groups("file")))))
             End If
             If Regex.IsMatch(sql, "\sfrom\s+master\.dbo\.sysfiles\s", Options) Then
                 Dim files As New SqliteCommand("SELECT @file AS filename", connection.Database)
@@ -142,8 +140,16 @@ Namespace Global.System.Data.OleDb
             Return s
         End Function
 
-        Private Shared Function FileOf(ByVal m As Match) As String
-            Return m.Groups("file").Value.Replace("''", "'")
+        Private Shared Function Literal(ByVal g As Group) As String
+            Return g.Value.Replace("''", "'")
+        End Function
+
+        ''' <summary>
+        ''' The connection setting of a backup file that must exist.
+        ''' </summary>
+        Private Shared Function MediaSetting(ByVal media As String) As String
+            If Not IO.File.Exists(media) Then Throw New IO.FileNotFoundException("Cannot open backup device '" & media & "': the file does not exist", media)
+            Return OleDbConnection.FileSetting(media)
         End Function
 
         ''' <summary>
@@ -175,8 +181,7 @@ Namespace Global.System.Data.OleDb
             If m.Success Then position = CInt(m.Groups(1).Value)
             Dim content() As Byte
             Dim logicalName As String
-            If Not IO.File.Exists(media) Then Throw New IO.FileNotFoundException("Cannot open backup device '" & media & "': the file does not exist", media)
-            Using c As New SqliteConnection(OleDbConnection.FileSetting(media))
+            Using c As New SqliteConnection(MediaSetting(media))
                 c.Open()
                 Dim query As New SqliteCommand("SELECT content, logical_name FROM backupset WHERE position = @p0", c)
                 query.Parameters.AddWithValue("@p0", position)
@@ -188,7 +193,7 @@ Namespace Global.System.Data.OleDb
             End Using
             Dim target As String = OleDbConnection.ServerFile(database)
             For Each move As Match In Regex.Matches(settings, "MOVE\s+'(?<logical>(?:[^']|'')*)'\s+TO\s+'(?<file>(?:[^']|'')*)'", Options)
-                If move.Groups("logical").Value.Replace("''", "'") = logicalName Then target = FileOf(move)
+                If Literal(move.Groups("logical")) = logicalName Then target = Literal(move.Groups("file"))
             Next
             IO.File.WriteAllBytes(target, content)
         End Sub
