@@ -67,6 +67,12 @@ Public Class MainWindowTests
         Assert.Same(f.TabResults, f.TabControl1.SelectedTab)
         Assert.Equal("weekly", f.resultGrid.Rows(1).Cells(1).FormattedValue)
         Assert.Equal("2002-03-04 05:06:07.089", f.resultGrid.Rows(1).Cells(2).FormattedValue)
+        Assert.Equal(String.Join(vbCrLf, "Command timeout changed to 30 seconds", "Command completed successfully", "2 rows affected", ""), f.resultBox.Text)
+
+        ' A statement that changes no rows reports none, not the count of the one before it.
+        f.queryEntry.Text = "update jobs set name = name" & vbCrLf & "go" & vbCrLf & "create table t2 (a int)"
+        f.cmdQueryExecute.PerformClick()
+        Assert.Equal("2 rows affected" & vbCrLf & "Command completed successfully" & vbCrLf, f.resultBox.Text)
 
         f.queryEntry.Text = "select * from nosuch" & vbCrLf & "go" & vbCrLf & "delete from jobs"
         f.cmdQueryExecute.PerformClick()
@@ -109,5 +115,12 @@ Public Class MainWindowTests
         Assert.Equal("select 1", f.queryEntry.Text)
         Assert.Equal("Query loaded", Status(f))
         f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ExitClosesTheWindow()
+        Dim f As Form1 = StartMain(Nothing)
+        f.cmdExit.PerformClick()
+        Assert.True(f.IsDisposed)
     End Sub
 End Class

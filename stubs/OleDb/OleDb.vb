@@ -87,7 +87,16 @@ Namespace Global.System.Data.OleDb
         Public Function ExecuteNonQuery() As Integer
             Dim c As SqliteCommand = Prepare()
             If c Is Nothing Then Return -1
-            Return c.ExecuteNonQuery()
+            ' As the server does: -1 for a batch that changes no rows by its kind, else the rows
+            ' that this batch changed (SQLite's own count can be left over from an earlier command).
+            If Not Regex.IsMatch(sql, "\b(?:INSERT|UPDATE|DELETE)\b", Options) Then
+                c.ExecuteNonQuery()
+                Return -1
+            End If
+            Dim changes As New SqliteCommand("SELECT total_changes()", c.Connection)
+            Dim before As Long = CLng(changes.ExecuteScalar())
+            c.ExecuteNonQuery()
+            Return CInt(CLng(changes.ExecuteScalar()) - before)
         End Function
 
         Public Function ExecuteReader() As OleDbDataReader
