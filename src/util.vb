@@ -54,29 +54,31 @@ Module util
     End Sub
 
     Friend Function ServiceStopped() As Boolean
+        Dim sc As ServiceController = Nothing
         Try
-            Dim sc As ServiceController
             Try
-                ' A failing constructor is taken as the service not being installed, which counts
-                ' as stopped.
                 sc = New ServiceController("adtempus")
             Catch e As Exception
                 ' Service not installed
                 Return True
             End Try
-            ' Transitional states such as StopPending count as not stopped; errors reading status
-            ' give False.
+            ' Transitional states such as StopPending count as not stopped; other errors reading
+            ' status give False.
             Return (sc.Status = ServiceControllerStatus.Stopped)
+        Catch e As InvalidOperationException
+            ' The constructor does not check the name: reading Status of a service that is not
+            ' installed throws this, and a missing service counts as stopped.
+            Return True
         Catch e As Exception
             Return False
         Finally
-
+            If sc IsNot Nothing Then sc.Dispose()
         End Try
     End Function
 
     Friend Function StopService() As Boolean
+        Dim sc As ServiceController = Nothing
         Try
-            Dim sc As ServiceController
             Try
                 sc = New ServiceController("adtempus")
             Catch e As Exception
@@ -104,10 +106,13 @@ Module util
             Else
                 Return False
             End If
+        Catch e As InvalidOperationException
+            ' Status of a service that is not installed: there is nothing to stop.
+            Return True
         Catch e As Exception
             Return False
         Finally
-
+            If sc IsNot Nothing Then sc.Dispose()
         End Try
     End Function
 

@@ -1,6 +1,7 @@
 ' Stand-in for Windows' service control, which Mono lacks (its Status throws). On this machine a
 ' service is a process of the service's name: it runs while such a process runs, and stopping it
-' ends those processes. Only the members that util.vb calls are here.
+' ends those processes. Only the members that util.vb calls are here; it holds no handle, so
+' Dispose has nothing to release.
 Namespace Global.System.ServiceProcess
 
     Public Enum ServiceControllerStatus
@@ -9,6 +10,7 @@ Namespace Global.System.ServiceProcess
     End Enum
 
     Public Class ServiceController
+        Inherits System.ComponentModel.Component
 
         Private ReadOnly serviceName As String
         Private currentStatus As ServiceControllerStatus
