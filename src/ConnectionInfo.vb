@@ -36,7 +36,7 @@ Public Class ConnectionInfo
             Else
                 Server = m.Groups(1).Value
                 Instance = m.Groups(2).Value
-                If Instance = "adtempus" And Server = "127.0.0.1" Or Server = "localhost" Or Server = System.Windows.Forms.SystemInformation.ComputerName Then
+                If Instance = "adtempus" And (Server = "127.0.0.1" Or Server = "localhost" Or Server = System.Windows.Forms.SystemInformation.ComputerName) Then
                     DatabaseType = DatabaseTypeEnum.MSDE
                 Else
                     DatabaseType = DatabaseTypeEnum.SQLServer

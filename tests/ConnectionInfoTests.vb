@@ -7,9 +7,12 @@ Public Class ConnectionInfoTests
         Assert.Equal({"SRV", "INST", "db1", "u", "p"}, {c.Server, c.Instance, c.DatabaseName, c.UserID, c.Password})
         Assert.Equal(ConnectionInfo.DatabaseTypeEnum.SQLServer, c.DatabaseType)
 
+        ' The local server is MSDE by its instance alone.
         c = New ConnectionInfo
-        Assert.True(c.Parse("Provider=SQLOLEDB;server=localhost;database=db2"))
+        Assert.True(c.Parse("Provider=SQLOLEDB;server=localhost\adtempus;database=db2"))
         Assert.Equal(ConnectionInfo.DatabaseTypeEnum.MSDE, c.DatabaseType)
+        Assert.True(c.Parse("Provider=SQLOLEDB;server=localhost;database=db2"))
+        Assert.Equal(ConnectionInfo.DatabaseTypeEnum.SQLServer, c.DatabaseType)
         Assert.False(New ConnectionInfo().Parse("Provider=SQLOLEDB;server=srv"))
 
         c = New ConnectionInfo
