@@ -42,6 +42,9 @@ Public Class dlgBuildConnectionString
             Else
                 connectionStringBox.Text &= ";integrated security=SSPI"
             End If
+        ElseIf accessFileName.Text.Length > 0 Then
+            ' The path is quoted, as it may hold spaces or semicolons.
+            connectionStringBox.Text = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=""" & accessFileName.Text & """"
         Else
             connectionStringBox.Text = ""
         End If

@@ -54,6 +54,20 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub SetConnectionOpensOnTheConnectionInUse()
+        NewDatabase("sched", "create table jobs (id integer)")
+        For Each stored As String In {SqlServer("sched"), "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=""" & DataFile("sched") & """"}
+            Dim f As Form1 = StartMain(stored)
+            Using d As New Dialogs(Sub(dlg As Form) CType(dlg, dlgBuildConnectionString).btnOK.PerformClick())
+                f.cmdSetConnection.PerformClick()
+                d.Check()
+            End Using
+            Assert.Equal("Connected to " & stored, Status(f))
+            f.Close()
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ExecuteRunsEachBatchAndStopsAtAFailure()
         NewDatabase("sched")
         Dim f As Form1 = StartMain(SqlServer("sched"))
