@@ -67,9 +67,10 @@ Public Class BackupWizard
         Wizard.CancelButtonEnabled = False
         Try
             Me.Cursor = Cursors.WaitCursor
-            ' This runs the text as the user edited it. The connection is not opened or closed
-            ' here.
+            ' This runs the text as the user edited it, with no time limit, since a backup can
+            ' take longer than the default 30 seconds. The connection is not opened or closed here.
             Dim cmd As New System.Data.OleDb.OleDbCommand(sqlDisplay.Text, connection)
+            cmd.CommandTimeout = 0
             cmd.ExecuteNonQuery()
             ShowTextboxMessage(messageDisplay, "Backup completed" & vbCrLf & "Click Finish to close the Wizard", True)
             Wizard.FinishButtonEnabled = True

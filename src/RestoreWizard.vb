@@ -76,6 +76,8 @@ Partial Public Class RestoreWizard
 
 			util.ShowTextboxMessage(sqlDisplay, b.ToString, True)
 		Catch e As Exception
+			' No script from an earlier pass is left to run.
+			sqlDisplay.Text = ""
 			ShowError("Error: " & e.Message)
 		Finally
 		End Try
@@ -118,6 +120,7 @@ Partial Public Class RestoreWizard
 				d.Fill(fileInfo, "Files")
 			Catch err As Exception
 				ShowError("Failed to read backup file: " & err.Message)
+				e.Cancel = True
 			End Try
 		Catch ex As Exception
 			ShowError("An error occurred: " & ex.Message)
@@ -150,8 +153,9 @@ Partial Public Class RestoreWizard
 			Dim c As OleDbCommand = New OleDbCommand("use master", connection)
 			c.ExecuteNonQuery()
 			' This runs the text as the user left it, so edits made on the previous page
-			' apply.
+			' apply. Like a backup, a restore has no time limit.
 			c = New OleDbCommand(sqlDisplay.Text, connection)
+			c.CommandTimeout = 0
 			c.ExecuteNonQuery()
 
 			util.ShowTextboxMessage(messageDisplay, "Restore completed" & ControlChars.CrLf & "Click Finish to close the Wizard", False)

@@ -89,6 +89,27 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub RestoreStaysOnTheFilePageWhenTheFileCannotBeRead()
+        Dim folder As String = NewDatabase("sched", "create table jobs (id integer)")
+        Dim f As Form1 = StartMain(SqlServer("sched"))
+        Dim file As String = Path.Combine(folder, "bad.dat_bak")
+        IO.File.WriteAllText(file, "not a backup")
+        Using d As New Dialogs(Sub(dlg As Form)
+                                   Dim w As RestoreWizard = CType(dlg, RestoreWizard)
+                                   w.Wizard.nextButton.PerformClick()
+                                   w.tbFileName.Text = file
+                                   w.Wizard.nextButton.PerformClick()
+                                   Assert.Same(w.SelectFilePage, w.Wizard.SelectedPage)
+                                   w.Close()
+                               End Sub, "OK")
+            f.mnuRestoreDatabase.PerformClick()
+            d.Check()
+            Assert.Equal({"Database Restore Wizard", "Error"}, d.Captions)
+        End Using
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub BackupToAMissingFolderFailsAndLetsTheUserGoBack()
         Dim folder As String = NewDatabase("sched", "create table jobs (id integer)")
         Dim f As Form1 = StartMain(SqlServer("sched"))
