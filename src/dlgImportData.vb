@@ -74,6 +74,9 @@ Public Class dlgImportData
             Next
 
         Catch e1 As Exception
+            ' Nothing of an earlier file is left to import.
+            tableList.Items.Clear()
+            btnImport.Enabled = False
             MsgBox("Error reading import file: " + e1.Message, MsgBoxStyle.Exclamation, "Error")
             Exit Sub
         Finally
@@ -110,11 +113,6 @@ Public Class dlgImportData
                 Dim adapter As OleDbDataAdapter
 
                 Try
-                    ' Each delete runs at once on the connection, before later tables are
-                    ' processed and before any imported row is written.
-                    If cbDeleteExisting.Checked = True Then
-                        DeleteData(connection, tn)
-                    End If
                     adapter = New OleDbDataAdapter("SELECT * FROM [" + tn.Replace("]", "]]") + "]", connection)
                     adapter.Fill(ds, tn)
 
@@ -137,6 +135,15 @@ Public Class dlgImportData
                 End Try
 
             Next
+
+            ' The deletes run only once every checked table has been read, so a table that fails
+            ' above leaves all data as it was. Each is emptied before any imported row is written.
+            If cbDeleteExisting.Checked = True Then
+                For Each info As AdapterInfo In adapters
+                    DeleteData(connection, info.tableName)
+                    ds.Tables(info.tableName).Clear()
+                Next
+            End If
 
             ' Tables present in the file but unchecked are merged too, but they have no adapter,
             ' so they are never written.

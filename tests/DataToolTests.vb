@@ -51,6 +51,38 @@ Public Class DataToolTests
     End Sub
 
     <Fact>
+    Public Sub ImportKeepsTheDataWhenTheFileOrATableFails()
+        Dim folder As String = NewDatabase("sched", Tables, "insert into jobs values (1, 'nightly')")
+        Dim data As New DataSet
+        data.Tables.Add("jobs").Columns.Add("id", GetType(Long))
+        data.Tables("jobs").Rows.Add(2)
+        data.Tables.Add("nosuch").Columns.Add("a")
+        Dim file As String = Path.Combine(folder, "import.xml")
+        data.WriteXml(file, XmlWriteMode.WriteSchema)
+        Dim bad As String = Path.Combine(folder, "bad.xml")
+        IO.File.WriteAllText(bad, "not xml")
+        Dim f As Form1 = StartMain(SqlServer("sched"))
+        ' A file that cannot be read leaves nothing to import; with a good file again, the table
+        ' missing in the database stops the import before any table is emptied.
+        Using d As New Dialogs(Sub(dlg As Form)
+                                   Dim x As dlgImportData = CType(dlg, dlgImportData)
+                                   x.btnSelectBackupFile.PerformClick()
+                                   x.btnSelectBackupFile.PerformClick()
+                                   Assert.False(x.btnImport.Enabled)
+                                   Assert.Empty(x.tableList.Items)
+                                   x.btnSelectBackupFile.PerformClick()
+                                   x.btnImport.PerformClick()
+                                   x.Close()
+                               End Sub, file, bad, "OK", file, "OK")
+            f.mnuImportData.PerformClick()
+            d.Check()
+            Assert.Equal("Error", d.Captions.Last())
+        End Using
+        Assert.Equal({"1,nightly"}, Rows("sched", "select * from jobs"))
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub ExportingTwiceToOneFileWritesEachRowOnce()
         Dim folder As String = NewDatabase("sched", Tables, "insert into jobs values (1, 'nightly')")
         Dim f As Form1 = StartMain(SqlServer("sched"))
