@@ -37,6 +37,7 @@ Public Class Form1
             ClearMessageWindow()
             ShowHourglass(True)
             ShowStatusMessage("Connecting")
+            If connection IsNot Nothing Then connection.Close()
             connection = New OleDb.OleDbConnection(connectionString)
             connection.Open()
             ShowStatusMessage("Connected to " & connectionString)
@@ -245,9 +246,9 @@ Public Class Form1
     Private Sub EnableQuery(ByVal enable As Boolean)
         queryEntry.Enabled = enable
         cmdQueryExecute.Enabled = enable
-        ' Callers run this after ConnectDatabase, so it sets the final backup and restore menu
-        ' state, replacing what ConnectDatabase chose.
-        If databaseType = ConnectionInfo.DatabaseTypeEnum.Access Then
+        ' Callers run this after ConnectDatabase, so it keeps backup and restore to the types
+        ' for which ConnectDatabase enabled them.
+        If databaseType <> ConnectionInfo.DatabaseTypeEnum.SQLServer And databaseType <> ConnectionInfo.DatabaseTypeEnum.MSDE Then
             enable = False
         End If
         mnuBackupDatabase.Enabled = enable
@@ -395,9 +396,9 @@ Public Class Form1
             Return
         End If
         Try
-            Dim writer As TextWriter = File.CreateText(dlg.FileName)
-            writer.Write(resultBox.Text)
-            writer.Close()
+            Using writer As TextWriter = File.CreateText(dlg.FileName)
+                writer.Write(resultBox.Text)
+            End Using
             ShowStatusMessage("Results saved to file " & dlg.FileName)
         Catch ex As Exception
             ShowError(ex.Message)
@@ -420,9 +421,9 @@ Public Class Form1
             Return False
         End If
         Try
-            Dim writer As TextWriter = File.CreateText(dlg.FileName)
-            writer.Write(queryEntry.Text)
-            writer.Close()
+            Using writer As TextWriter = File.CreateText(dlg.FileName)
+                writer.Write(queryEntry.Text)
+            End Using
             ShowStatusMessage("Query saved to file " & dlg.FileName)
             Return True
         Catch ex As Exception

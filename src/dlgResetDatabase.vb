@@ -68,6 +68,7 @@ Public Class dlgResetDatabase
             Cancel_Button.Text = "Close"
 
         Catch ex As Exception
+            LogMessage("Database reset failed", ex)
         Finally
             System.Windows.Forms.Cursor.Current = Cursors.Default
         End Try

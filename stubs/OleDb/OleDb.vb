@@ -27,6 +27,10 @@ Namespace Global.System.Data.OleDb
             End If
         End Sub
 
+        Public Sub Close()
+            If Database IsNot Nothing Then Database.Close()
+        End Sub
+
         Private Function Setting(ByVal key As String) As String
             Dim value As Object = Nothing
             settings.TryGetValue(key, value)
