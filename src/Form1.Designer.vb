@@ -36,13 +36,13 @@ Partial Class Form1
     Friend WithEvents cmdSaveResults As System.Windows.Forms.MenuItem
     Friend WithEvents cmdSaveQuery As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
-    Friend WithEvents cmFileOpen As System.Windows.Forms.MenuItem
+    Friend WithEvents cmdFileOpen As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuBackupDatabase As System.Windows.Forms.MenuItem
     Friend WithEvents mnuRestoreDatabase As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuResetDatabase As System.Windows.Forms.MenuItem
     Friend WithEvents mnuExportData As System.Windows.Forms.MenuItem
     Friend WithEvents mnuImportData As System.Windows.Forms.MenuItem
     Friend WithEvents resultGrid As System.Windows.Forms.DataGridView
@@ -56,7 +56,7 @@ Partial Class Form1
         Me.MenuItem2 = New System.Windows.Forms.MenuItem
         Me.cmdSetConnection = New System.Windows.Forms.MenuItem
         Me.MenuItem3 = New System.Windows.Forms.MenuItem
-        Me.cmFileOpen = New System.Windows.Forms.MenuItem
+        Me.cmdFileOpen = New System.Windows.Forms.MenuItem
         Me.MenuItem5 = New System.Windows.Forms.MenuItem
         Me.cmdSaveResults = New System.Windows.Forms.MenuItem
         Me.cmdSaveQuery = New System.Windows.Forms.MenuItem
@@ -70,7 +70,7 @@ Partial Class Form1
         Me.mnuExportData = New System.Windows.Forms.MenuItem
         Me.mnuImportData = New System.Windows.Forms.MenuItem
         Me.MenuItem8 = New System.Windows.Forms.MenuItem
-        Me.MenuItem9 = New System.Windows.Forms.MenuItem
+        Me.mnuResetDatabase = New System.Windows.Forms.MenuItem
         Me.StatusBar1 = New System.Windows.Forms.StatusBar
         Me.TabControl1 = New System.Windows.Forms.TabControl
         Me.TabResults = New System.Windows.Forms.TabPage
@@ -125,7 +125,7 @@ Partial Class Form1
         'MenuItem2
         '
         Me.MenuItem2.Index = 0
-        Me.MenuItem2.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.cmdSetConnection, Me.MenuItem3, Me.cmFileOpen, Me.MenuItem5, Me.cmdSaveResults, Me.cmdSaveQuery, Me.MenuItem4, Me.cmdExit})
+        Me.MenuItem2.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.cmdSetConnection, Me.MenuItem3, Me.cmdFileOpen, Me.MenuItem5, Me.cmdSaveResults, Me.cmdSaveQuery, Me.MenuItem4, Me.cmdExit})
         Me.MenuItem2.Text = "&File"
         '
         'cmdSetConnection
@@ -138,10 +138,10 @@ Partial Class Form1
         Me.MenuItem3.Index = 1
         Me.MenuItem3.Text = "-"
         '
-        'cmFileOpen
+        'cmdFileOpen
         '
-        Me.cmFileOpen.Index = 2
-        Me.cmFileOpen.Text = "&Open..."
+        Me.cmdFileOpen.Index = 2
+        Me.cmdFileOpen.Text = "&Open..."
         '
         'MenuItem5
         '
@@ -183,7 +183,7 @@ Partial Class Form1
         'MenuItem6
         '
         Me.MenuItem6.Index = 2
-        Me.MenuItem6.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuBackupDatabase, Me.mnuRestoreDatabase, Me.mnuExportData, Me.mnuImportData, Me.MenuItem8, Me.MenuItem9})
+        Me.MenuItem6.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuBackupDatabase, Me.mnuRestoreDatabase, Me.mnuExportData, Me.mnuImportData, Me.MenuItem8, Me.mnuResetDatabase})
         Me.MenuItem6.Text = "&Tools"
         '
         'mnuBackupDatabase
@@ -213,10 +213,10 @@ Partial Class Form1
         Me.MenuItem8.Index = 4
         Me.MenuItem8.Text = "-"
         '
-        'MenuItem9
+        'mnuResetDatabase
         '
-        Me.MenuItem9.Index = 5
-        Me.MenuItem9.Text = "Reinitiali&ze Database..."
+        Me.mnuResetDatabase.Index = 5
+        Me.mnuResetDatabase.Text = "Reinitiali&ze Database..."
         '
         'StatusBar1
         '

@@ -191,7 +191,7 @@ Public Class Form1
             ' The name "Result" must match the table name given to Fill above. It is set after
             ' DataSource, because Mono's grid clears DataMember when DataSource changes.
             resultGrid.DataMember = "Result"
-            SelectResutTab()
+            SelectResultTab()
             ShowStatusMessage(ds.Tables("Result").Rows.Count & " row(s) selected")
             Return True
         Catch ex As Exception
@@ -212,7 +212,7 @@ Public Class Form1
         TabControl1.SelectedTab = TabMessages
     End Sub
 
-    Private Sub SelectResutTab()
+    Private Sub SelectResultTab()
         TabControl1.SelectedTab = TabResults
     End Sub
 
@@ -436,7 +436,7 @@ Public Class Form1
     End Sub
 #End Region
 
-    Private Sub cmFileOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmFileOpen.Click
+    Private Sub cmdFileOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFileOpen.Click
         If (queryEntry.Text.Length > 0) Then
             Dim response As MsgBoxResult = MsgBox("Save current query first", MsgBoxStyle.Question Or MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore, "Confirm")
             If response = MsgBoxResult.Cancel Then
@@ -499,7 +499,7 @@ Public Class Form1
         dlg.ShowDialog(Me)
     End Sub
 
-    Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
+    Private Sub mnuResetDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuResetDatabase.Click
         Dim connInfo As New ConnectionInfo
         connInfo.Parse(connectionString)
         Dim dlg As New dlgResetDatabase(connInfo, connection)

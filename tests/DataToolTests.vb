@@ -122,7 +122,7 @@ Public Class DataToolTests
                                    log = x.outputBox.Text
                                    x.Cancel_Button.PerformClick()
                                End Sub, "OK", "Yes", file)
-            f.MenuItem9.PerformClick()
+            f.mnuResetDatabase.PerformClick()
             d.Check()
         End Using
         Assert.Contains("Deleted 1 rows from table jobs", log)

@@ -123,7 +123,7 @@ Public Class MainWindowTests
         ' Open asks first whether to save the query in the box; No goes on to the file.
         File.WriteAllText(query, "select 1")
         Using d As New Dialogs("No", query)
-            f.cmFileOpen.PerformClick()
+            f.cmdFileOpen.PerformClick()
             d.Check()
         End Using
         Assert.Equal("select 1", f.queryEntry.Text)
