@@ -13,9 +13,9 @@ Partial Class dlgExportData
         MyBase.Dispose(disposing)
     End Sub
     Friend WithEvents btnCancel As System.Windows.Forms.Button
-    Friend WithEvents btnImport As System.Windows.Forms.Button
+    Friend WithEvents btnExport As System.Windows.Forms.Button
     Friend WithEvents tableList As System.Windows.Forms.CheckedListBox
-    Friend WithEvents btnSelectBackupFile As System.Windows.Forms.Button
+    Friend WithEvents btnSelectFile As System.Windows.Forms.Button
     Friend WithEvents exportFileName As System.Windows.Forms.TextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
 
@@ -28,9 +28,9 @@ Partial Class dlgExportData
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.btnCancel = New System.Windows.Forms.Button
-        Me.btnImport = New System.Windows.Forms.Button
+        Me.btnExport = New System.Windows.Forms.Button
         Me.tableList = New System.Windows.Forms.CheckedListBox
-        Me.btnSelectBackupFile = New System.Windows.Forms.Button
+        Me.btnSelectFile = New System.Windows.Forms.Button
         Me.exportFileName = New System.Windows.Forms.TextBox
         Me.Label2 = New System.Windows.Forms.Label
         Me.Label1 = New System.Windows.Forms.Label
@@ -44,13 +44,13 @@ Partial Class dlgExportData
         Me.btnCancel.TabIndex = 7
         Me.btnCancel.Text = "Close"
         '
-        'btnImport
+        'btnExport
         '
-        Me.btnImport.Location = New System.Drawing.Point(239, 221)
-        Me.btnImport.Name = "btnImport"
-        Me.btnImport.Size = New System.Drawing.Size(75, 23)
-        Me.btnImport.TabIndex = 6
-        Me.btnImport.Text = "Export"
+        Me.btnExport.Location = New System.Drawing.Point(239, 221)
+        Me.btnExport.Name = "btnExport"
+        Me.btnExport.Size = New System.Drawing.Size(75, 23)
+        Me.btnExport.TabIndex = 6
+        Me.btnExport.Text = "Export"
         '
         'tableList
         '
@@ -60,13 +60,13 @@ Partial Class dlgExportData
         Me.tableList.Size = New System.Drawing.Size(392, 94)
         Me.tableList.TabIndex = 8
         '
-        'btnSelectBackupFile
+        'btnSelectFile
         '
-        Me.btnSelectBackupFile.Location = New System.Drawing.Point(375, 77)
-        Me.btnSelectBackupFile.Name = "btnSelectBackupFile"
-        Me.btnSelectBackupFile.Size = New System.Drawing.Size(24, 23)
-        Me.btnSelectBackupFile.TabIndex = 11
-        Me.btnSelectBackupFile.Text = "..."
+        Me.btnSelectFile.Location = New System.Drawing.Point(375, 77)
+        Me.btnSelectFile.Name = "btnSelectFile"
+        Me.btnSelectFile.Size = New System.Drawing.Size(24, 23)
+        Me.btnSelectFile.TabIndex = 11
+        Me.btnSelectFile.Text = "..."
         '
         'exportFileName
         '
@@ -99,12 +99,12 @@ Partial Class dlgExportData
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(410, 271)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.btnSelectBackupFile)
+        Me.Controls.Add(Me.btnSelectFile)
         Me.Controls.Add(Me.exportFileName)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.tableList)
         Me.Controls.Add(Me.btnCancel)
-        Me.Controls.Add(Me.btnImport)
+        Me.Controls.Add(Me.btnExport)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False

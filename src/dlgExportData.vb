@@ -27,7 +27,7 @@ Public Class dlgExportData
 
     End Sub
 
-    Private Sub dlgImportData_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub dlgExportData_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim reader As OleDbDataReader
 
@@ -49,13 +49,13 @@ Public Class dlgExportData
             Next
         Catch e1 As Exception
             ' After a read failure the list keeps whatever names were read before the error.
-            btnSelectBackupFile.Enabled = False
+            btnSelectFile.Enabled = False
             MsgBox("Error reading database: " + e1.Message, MsgBoxStyle.Exclamation, "Error")
         End Try
 
     End Sub
 
-    Private Sub btnSelectBackupFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectBackupFile.Click
+    Private Sub btnSelectFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectFile.Click
 
         Dim fd As New SaveFileDialog()
         fd.AddExtension = True
@@ -72,7 +72,7 @@ Public Class dlgExportData
 
     End Sub
 
-    Private Sub btnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImport.Click
+    Private Sub btnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click
 
         Try
             Cursor.Current = Cursors.WaitCursor

@@ -15,7 +15,7 @@ Partial Class dlgImportData
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents btnImport As System.Windows.Forms.Button
     Friend WithEvents tableList As System.Windows.Forms.CheckedListBox
-    Friend WithEvents btnSelectBackupFile As System.Windows.Forms.Button
+    Friend WithEvents btnSelectFile As System.Windows.Forms.Button
     Friend WithEvents exportFileName As System.Windows.Forms.TextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
 
@@ -31,7 +31,7 @@ Partial Class dlgImportData
         Me.btnCancel = New System.Windows.Forms.Button
         Me.btnImport = New System.Windows.Forms.Button
         Me.tableList = New System.Windows.Forms.CheckedListBox
-        Me.btnSelectBackupFile = New System.Windows.Forms.Button
+        Me.btnSelectFile = New System.Windows.Forms.Button
         Me.exportFileName = New System.Windows.Forms.TextBox
         Me.Label2 = New System.Windows.Forms.Label
         Me.cbDeleteExisting = New System.Windows.Forms.CheckBox
@@ -63,13 +63,13 @@ Partial Class dlgImportData
         Me.tableList.Size = New System.Drawing.Size(392, 94)
         Me.tableList.TabIndex = 8
         '
-        'btnSelectBackupFile
+        'btnSelectFile
         '
-        Me.btnSelectBackupFile.Location = New System.Drawing.Point(375, 127)
-        Me.btnSelectBackupFile.Name = "btnSelectBackupFile"
-        Me.btnSelectBackupFile.Size = New System.Drawing.Size(24, 23)
-        Me.btnSelectBackupFile.TabIndex = 11
-        Me.btnSelectBackupFile.Text = "..."
+        Me.btnSelectFile.Location = New System.Drawing.Point(375, 127)
+        Me.btnSelectFile.Name = "btnSelectFile"
+        Me.btnSelectFile.Size = New System.Drawing.Size(24, 23)
+        Me.btnSelectFile.TabIndex = 11
+        Me.btnSelectFile.Text = "..."
         '
         'exportFileName
         '
@@ -113,7 +113,7 @@ Partial Class dlgImportData
         Me.ClientSize = New System.Drawing.Size(410, 329)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.cbDeleteExisting)
-        Me.Controls.Add(Me.btnSelectBackupFile)
+        Me.Controls.Add(Me.btnSelectFile)
         Me.Controls.Add(Me.exportFileName)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.tableList)

@@ -35,7 +35,7 @@ Public Class dlgImportData
     ''' The Import button is enabled only at the end of this method, after a file has been read
     ''' without error.
     ''' </summary>
-    Private Sub btnSelectBackupFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectBackupFile.Click
+    Private Sub btnSelectFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectFile.Click
 
         Dim fd As New OpenFileDialog()
         fd.AddExtension = True
