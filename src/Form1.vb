@@ -305,7 +305,6 @@ Public Class Form1
         Dim objPassword As Object
         Dim userID As String = ""
         Dim password As String = ""
-        Dim tagValue As String = ""
         Dim versionString As String = ""
 
         ' Location: HKLM\Software\...\adTempus\{Version}\Database 
@@ -517,7 +516,7 @@ Public Class Form1
             e.FormattingApplied = True
             ' Array.ToString returns the type name, such as System.Byte[], so binary columns show
             ' that name instead of their bytes.
-            e.Value = CType(e.Value, Array).ToString()
+            e.Value = e.Value.ToString()
         End If
     End Sub
 

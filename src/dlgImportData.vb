@@ -176,7 +176,7 @@ Public Class dlgImportData
     ''' </summary>
     Private Sub DeleteData(ByVal connection As OleDbConnection, ByVal tableName As String)
         Dim command As New OleDbCommand("delete from [" & tableName.Replace("]", "]]") & "]", connection)
-        Dim rows As Integer = command.ExecuteNonQuery()
+        command.ExecuteNonQuery()
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
